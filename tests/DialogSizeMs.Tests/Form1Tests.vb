@@ -5,6 +5,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub ClosingTheMainWindowEndsTheRunAndSavesTheSettings()
         Dim app = DialogSizeMs.My.MyProject.Application
+        ' A value other than the one saved before, so that only this run's save passes the check.
         Dim wanted As New Point(If(New DialogSizeMs.My.MySettings().TopLeft.X = 140, 150, 140), 130)
         DialogSizeMs.My.MySettings.Default.TopLeft = wanted
         Dim mainForm As Form = Nothing
@@ -31,6 +32,7 @@ Public Class Form1Tests
         DialogSizeMs.My.MySettings.Default.size = New Size(600, 450)
         Dim form = DialogSizeMs.My.MyProject.Forms.Form1
         form.Show()
+        ' Closed after a few ticks at the latest, so that a broken job fails instead of hanging.
         Dim ticks = 0
         AddHandler form.Timer1.Tick, Sub(sender, e)
                                          Dim dialog = Application.OpenForms.Cast(Of Form)().First(Function(f) f.Text = "Open File")
