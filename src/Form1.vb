@@ -29,10 +29,12 @@ Public Class Form1
         ' dialog is open.
         dlg_open.ShowDialog()
         Timer1.Enabled = False
-        ' rect holds the last logged tick, so closing the dialog before the second tick saves an
-        ' older rectangle.
-        My.Settings.TopLeft = New Point(rect.Left, rect.Top)
-        My.Settings.size = New Size((rect.Right - rect.Left), (rect.Bottom - rect.Top))
+        ' rect holds the last logged tick; a dialog closed before the second tick logged none, so
+        ' the saved place stays.
+        If n > 1 Then
+            My.Settings.TopLeft = New Point(rect.Left, rect.Top)
+            My.Settings.size = New Size((rect.Right - rect.Left), (rect.Bottom - rect.Top))
+        End If
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

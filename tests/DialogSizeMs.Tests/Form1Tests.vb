@@ -51,4 +51,22 @@ Public Class Form1Tests
         Assert.Equal(New Point(200, 150), DialogSizeMs.My.MySettings.Default.TopLeft)
         Assert.Equal(New Size(600, 450), DialogSizeMs.My.MySettings.Default.size)
     End Sub
+
+    ' Job 4: a dialog closed on the first tick, before any rectangle was logged, leaves the saved place as it was.
+    <Fact>
+    Public Sub ClosingTheDialogBeforeAnyLogKeepsTheSavedPlace()
+        DialogSizeMs.My.MySettings.Default.TopLeft = New Point(120, 80)
+        DialogSizeMs.My.MySettings.Default.size = New Size(600, 450)
+        Dim form = DialogSizeMs.My.MyProject.Forms.Form1
+        form.Show()
+        AddHandler form.Timer1.Tick, Sub(sender, e) Application.OpenForms.Cast(Of Form)().First(Function(f) f.Text = "Open File").Close()
+
+        form.btn_open.PerformClick()
+
+        Dim lineCount = form.lst_log.Items.Count
+        form.Close()
+        Assert.Equal(0, lineCount)
+        Assert.Equal(New Point(120, 80), DialogSizeMs.My.MySettings.Default.TopLeft)
+        Assert.Equal(New Size(600, 450), DialogSizeMs.My.MySettings.Default.size)
+    End Sub
 End Class
